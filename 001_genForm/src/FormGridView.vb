@@ -114,6 +114,8 @@ Public Class FormGridView
                     .Pass = Pass,
                     .Service = Service,
                     .PRGID = PRGID,
+                    .Port = Port,
+                    .NetPath = NetPath,
                     .smrItem = smrItem
                 }.GenerateForm()
 
