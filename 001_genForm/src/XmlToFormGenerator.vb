@@ -564,6 +564,7 @@ Public Class XmlToFormGenerator
             isResizing = True
             resizeStartMouse = Control.MousePosition
             resizeStartSize = ctrl.Size
+            actionStartBounds = ctrl.Bounds
         ElseIf e.Button = MouseButtons.Left Then
             isDragging = True
             dragOffset = e.Location
