@@ -1,7 +1,8 @@
 -- Example data for the SKAETZZ screen: sqlite3 XEPDB1.db < example.sql (after schema.sql)
 INSERT INTO PRGDEF VALUES ('SKAETZZ', 'Estimate entry'), ('SKTOKMS', 'Customer master');
 INSERT INTO PRGUNT VALUES ('SKAETZZ', 'TOKCD.F', '11'), ('SKAETZZ', 'HINCD.F', '12'),
-    ('SKAETZZ', 'DENDT.F', '19'), ('SKAETZZ', 'TOKNM.F', '20');
+    ('SKAETZZ', 'DENDT.F', '19'), ('SKAETZZ', 'NYUDT.F', '13'), ('SKAETZZ', 'TOKNM.F', '20'),
+    ('SKTOKMS', 'HINCD.F', '11');
 INSERT INTO UNTREF VALUES ('SKTOKMS', 'TOKCD.F', '12');
 INSERT INTO UNTWND VALUES ('HINCD.F', 'WLS_LIST');
 INSERT INTO UNTDIC VALUES ('WLS_LIST', 'General list window');
