@@ -111,4 +111,37 @@ Public Class PreviewTests
                 Assert.Equal({Color.FromArgb(255, 255, 192), SystemColors.Window}, {Find(preview, "HD_TOKNM").BackColor, Find(preview, "HD_TOKCD").BackColor})
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub KeysShowHiddenMarkWidthsRestoreAndClose()
+        Dim shown As Form = Nothing
+        StartGenForm("SKAETZZ",
+            Sub(preview)
+                shown = preview
+                Dim code As Control = Find(preview, "HD_TOKCD")
+                Dim memo As Control = Find(preview, "HD_MEMO")
+                Click(code)
+                Press(preview, Keys.Control Or Keys.H)
+                Assert.Equal((True, Color.BlueViolet), (memo.Visible, memo.BackColor))
+
+                ' Widths of the form 3n+1 pass; the menu strip is never marked.
+                Press(preview, Keys.F8)
+                Assert.Equal({Color.Orange, Color.Orange, SystemColors.Window},
+                             {Find(preview, "HD_TOKNM").BackColor, Find(preview, "TP_HEAD").BackColor, code.BackColor})
+                Assert.NotEqual(Color.Orange, Find(preview, "MN_MAIN").BackColor)
+                Assert.True(Find(OpenDetails(), "HD_SCALE").Visible)
+
+                Mouse(code, "OnMouseDown", 5, 5)
+                Mouse(code, "OnMouseMove", 25, 5)
+                Mouse(code, "OnMouseUp", 25, 5)
+                Press(preview, Keys.F4)
+                Assert.Equal((New Point(15, 25), Color.FromArgb(255, 255, 192), False),
+                             (code.Location, Find(preview, "HD_TOKNM").BackColor, memo.Visible))
+                Assert.False(Find(OpenDetails(), "HD_SCALE").Visible)
+
+                Press(preview, Keys.F1)
+                Assert.True(preview.IsDisposed OrElse Not preview.Visible)
+            End Sub)
+        Assert.True(shown.IsDisposed)
+    End Sub
 End Class

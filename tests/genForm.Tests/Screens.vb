@@ -140,9 +140,15 @@ Friend Module Screens
         Return window.Controls.OfType(Of DataGridView)().Single()
     End Function
 
-    Public Function Rows(window As Form) As String()
-        Return Grid(window).Rows.Cast(Of DataGridViewRow)().Select(
-            Function(row) String.Join("|", row.Cells.Cast(Of DataGridViewCell)().Select(Function(cell) Trim(CStr(cell.Value))))).ToArray()
+    ''' <summary>The rows of a window's grid, or of the named one, as "cell|cell|...".</summary>
+    Public Function Rows(window As Form, Optional gridName As String = Nothing) As String()
+        Dim shown As DataGridView = If(gridName Is Nothing, Grid(window), CType(Find(window, gridName), DataGridView))
+        Return RowsOf(CType(shown.DataSource, DataTable))
+    End Function
+
+    Public Function RowsOf(table As DataTable) As String()
+        If table Is Nothing Then Return {}
+        Return table.Rows.Cast(Of DataRow)().Select(Function(row) String.Join("|", row.ItemArray.Select(Function(cell) Trim(CStr(cell))))).ToArray()
     End Function
 
     Public Sub ClickRow(window As Form, row As Integer, Optional method As String = "OnCellClick")
