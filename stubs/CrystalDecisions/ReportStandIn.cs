@@ -162,30 +162,36 @@ namespace CrystalDecisions.CrystalReports.Engine
         public Groups Groups { get; internal set; }
     }
 
-    public class Sections : IEnumerable
+    /// <summary>The engine's read-only collections: counted, indexed and enumerated.</summary>
+    public abstract class ReportCollection<T> : IEnumerable
     {
-        readonly List<Section> items;
+        readonly List<T> items;
 
-        internal Sections(List<Section> items)
-        {
-            this.items = items;
-        }
-
-        public IEnumerator GetEnumerator() => items.GetEnumerator();
-    }
-
-    public class Groups
-    {
-        readonly List<Group> items;
-
-        internal Groups(List<Group> items)
+        internal ReportCollection(List<T> items)
         {
             this.items = items;
         }
 
         public int Count => items.Count;
 
-        public Group this[int index] => items[index];
+        public T this[int index] => items[index];
+
+        public IEnumerator GetEnumerator() => items.GetEnumerator();
+    }
+
+    public class Sections : ReportCollection<Section>
+    {
+        internal Sections(List<Section> items) : base(items) { }
+    }
+
+    public class Groups : ReportCollection<Group>
+    {
+        internal Groups(List<Group> items) : base(items) { }
+    }
+
+    public class ReportObjects : ReportCollection<ReportObject>
+    {
+        internal ReportObjects(List<ReportObject> items) : base(items) { }
     }
 
     public class Group
@@ -205,18 +211,6 @@ namespace CrystalDecisions.CrystalReports.Engine
     public class SectionFormat
     {
         public bool EnableSuppress { get; internal set; }
-    }
-
-    public class ReportObjects : IEnumerable
-    {
-        readonly List<ReportObject> items;
-
-        internal ReportObjects(List<ReportObject> items)
-        {
-            this.items = items;
-        }
-
-        public IEnumerator GetEnumerator() => items.GetEnumerator();
     }
 
     public class ObjectFormat

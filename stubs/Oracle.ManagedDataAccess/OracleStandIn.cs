@@ -56,7 +56,7 @@ namespace Oracle.ManagedDataAccess.Client
 
     public sealed class OracleParameter
     {
-        public string ParameterName { get; }
+        internal string ParameterName { get; }
         public object Value { get; set; }
 
         internal OracleParameter(string name)
