@@ -48,13 +48,6 @@ public class ReportToJsonTests
         JToken line = entries[5];
         Assert.Equal(("Line1", "SingleLine", "", 0f), ((string)line["Name"], (string)line["valueOrigin"], (string)line["FontName"], (float)line["FontSize"]));
         Assert.Equal("DashLine", (string)entries[6]["valueOrigin"]);
-    }
-
-    [Fact]
-    public void FieldNamesAndSuppressionFollowTheirSource()
-    {
-        JArray entries = Convert(Report);
-
         // Formula fields take the definition's name and body; summaries keep the object's name.
         Assert.Equal(("Amount", "{@Amount}", "{ORDERS.QTY} * 2", "Left"),
             ((string)entries[3]["Name"], (string)entries[3]["valueOrigin"], (string)entries[3]["valueFormula"], (string)entries[3]["Alignment"]));

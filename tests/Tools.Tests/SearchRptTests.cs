@@ -50,15 +50,7 @@ public class SearchRptTests
              (string)found[0]["FontName"], (string)found[0]["Alignment"], (string)found[0]["GroupName"], (bool)found[0]["SuppressInSection"]));
         Assert.Equal(("{ORDERS.HINCD}", "HINCD"), ((string)found[2]["Item"], (string)found[2]["FoundText"]));
         Assert.Equal(("Field3", "Count ({ORDERS.HINCD})"), ((string)found[4]["Item"], (string)found[4]["FoundText"]));
-    }
-
-    [Fact]
-    public void GroupFieldComesFromTheSectionNameOrTheSummarysGroup()
-    {
-        string folder = Programs.NewFolder();
-
-        JArray found = Search(folder, Orders(folder), "HINCD", out _);
-
+        // The group field comes from the section's name, or from a summary's own group.
         Assert.Equal(" ", (string)found[0]["GroupField"]);
         Assert.Equal(("TOKCD", true, true), ((string)found[1]["GroupField"], (bool)found[1]["SuppressInSection"], (bool)found[1]["SuppressInItem"]));
         Assert.Equal("TOKCD", (string)found[4]["GroupField"]);
