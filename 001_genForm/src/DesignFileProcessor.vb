@@ -95,8 +95,8 @@ Public Class DesignFileProcessor
         Dim controlsAddRegex As New Regex("Me\.Controls\.Add\(Me\.(\w+)\)")
         Dim controlPanelRegex As New Regex("Me\.(\w+)\s*=\s*New\s*AppliTech\.Controls\.PanelSS", RegexOptions.IgnoreCase)
         Dim controlButtonSSRegex As New Regex("Me\.(\w+)\s*=\s*New\s*AppliTech\.Controls\.ButtonSS", RegexOptions.IgnoreCase)
-        Dim controlToolButtonSSRegex As New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.ToolStripButton", RegexOptions.IgnoreCase)
-        Dim controlToolbarRegex As New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.ToolStrip", RegexOptions.IgnoreCase)
+        Dim controlToolButtonSSRegex As New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.Forms\.ToolStripButton", RegexOptions.IgnoreCase)
+        Dim controlToolbarRegex As New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.Forms\.ToolStrip\b", RegexOptions.IgnoreCase)
         ' Only a strip named exactly TOOLBAR is matched here; other strips go through the
         ' generic AddRange check further down.
         Dim toolStripItemsAddRangeRegex As New Regex("Me\.TOOLBAR\.Items\.AddRange\(New System\.Windows\.Forms\.ToolStripItem\(\)\s*\{(.+?)\}\)")
@@ -305,11 +305,13 @@ Public Class DesignFileProcessor
             ' names are ignored.
             If Match.Success AndAlso controlsDict.ContainsKey(Match.Groups(1).Value) Then
                 Dim name = Match.Groups(1).Value
-                ' The CR marker is dropped, the LF marker becomes a line feed, and afterwards
-                ' every double quote is removed, including doubled quotes inside the caption.
+                ' The CR marker is dropped and the LF marker becomes a line feed, each with the
+                ' "&" joining it to the literals around it; afterwards every double quote is
+                ' removed, including doubled quotes inside the caption.
                 Dim text = Match.Groups(2).Value
                 ' Loại bỏ các ký tự thừa như & Global.Microsoft.VisualBasic.ChrW(13), & Global.Microsoft.VisualBasic.ChrW(10)
-                text = text.Replace("& Global.Microsoft.VisualBasic.ChrW(13)", "").Replace("& Global.Microsoft.VisualBasic.ChrW(10)", vbLf)
+                text = Regex.Replace(text, "\s*&\s*Global\.Microsoft\.VisualBasic\.ChrW\(13\)", "")
+                text = Regex.Replace(text, "\s*&\s*Global\.Microsoft\.VisualBasic\.ChrW\(10\)(\s*&)?\s*", vbLf)
                 ' Loại bỏ khoảng trắng thừa
                 text = text.Trim()
                 text = text.Replace("""", "").Trim()
@@ -486,9 +488,10 @@ Public Class DesignFileProcessor
                 Dim ctrl As ControlInfo
                 If controlsDict.TryGetValue(name, ctrl) Then
                     ctrl.FontName = fontName
-                    ' CInt rounds to the nearest integer, ties to even: "8.25" gives 8, "9.75"
-                    ' gives 10, "8.5" gives 8.
-                    ctrl.FontSize = CInt(fontSize)
+                    ' Val reads the dot as the decimal point on any culture, and CInt rounds to
+                    ' the nearest integer, ties to even: "8.25" gives 8, "9.75" gives 10, "8.5"
+                    ' gives 8.
+                    ctrl.FontSize = CInt(Val(fontSize))
                     controlsDict(name) = ctrl
                 End If
             End If

@@ -169,8 +169,8 @@ Public Class XmlToFormGenerator
             Dim backColorB As String = node.SelectSingleNode("BackColorB")?.InnerText
 
             ' STATUSBAR is matched by Name, not Type, and only the first one is built. txtStatus
-            ' exists only when the layout has a STATUSBAR. F4, a failed search and a clean F8
-            ' check all write to it.
+            ' is shown only when the layout has a STATUSBAR; without one, F4, a failed search and
+            ' a clean F8 check write to a box that is never placed.
             If name = "STATUSBAR" Then
                 Dim statusBarPanel As New Panel With {
                     .Name = name, .Location = New Point(x, y), .Size = New Size(width + 3, height), .Visible = True, .BackColor = Color.FromArgb(CInt(backColorR), CInt(backColorG), CInt(backColorB)), .BorderStyle = BorderStyle.FixedSingle}
@@ -180,6 +180,7 @@ Public Class XmlToFormGenerator
 
                 ' Tạo một đối tượng Bitmap từ hình ảnh gốc với kích thước mong muốn
                 Dim resizedImage As New Bitmap(originalImage, New Size(20, 22))
+                originalImage.Dispose()
                 ' Thêm PictureBox cho đèn vào STATUSBAR
                 Dim denkyu As New PictureBox With {
                     .Name = "denkyu", .Location = New Point(9, 4), .Size = New Size(20, 22), .Visible = True, .BorderStyle = BorderStyle.None, .Image = resizedImage
@@ -518,6 +519,9 @@ Public Class XmlToFormGenerator
                 ToolStripPanel.Controls.Add(control)
 
             End If
+            ' Until the control is placed on the form, Visible reads its own setting, which the
+            ' rules above have settled; F4 restores it from hiddenAtBuild.
+            If Not control.Visible Then hiddenAtBuild.Add(name)
             AddHandler control.Click, AddressOf Control_Click
             AddHandler control.GotFocus, AddressOf Control_Focus
             AddHandler control.Leave, AddressOf Control_Leave
@@ -553,7 +557,7 @@ Public Class XmlToFormGenerator
         Return generatedForm
     End Function
     Dim generatedForm As Form
-    Private txtStatus As TextBox
+    Private txtStatus As New TextBox
 
     Private Sub Control_MouseDown(sender As Object, e As MouseEventArgs)
         Dim ctrl = DirectCast(sender, Control)
@@ -606,12 +610,13 @@ Public Class XmlToFormGenerator
     End Sub
 
     Private Sub Control_MouseUp(sender As Object, e As MouseEventArgs)
+        Dim wasActing As Boolean = isDragging OrElse isResizing
         isDragging = False
         isResizing = False
         Dim ctrl = CType(sender, Control)
-        ' An entry is pushed only when the bounds differ from actionStartBounds, so a plain click
-        ' adds nothing to the undo stack.
-        If ctrl.Bounds <> actionStartBounds Then
+        ' An entry is pushed only at the end of a drag or resize whose bounds differ from
+        ' actionStartBounds, so a plain or right click adds nothing to the undo stack.
+        If wasActing AndAlso ctrl.Bounds <> actionStartBounds Then
             undoStack.Push(New ControlUndoInfo With {
                 .Target = ctrl,
                 .OldBounds = actionStartBounds,
@@ -749,6 +754,7 @@ Public Class XmlToFormGenerator
                                 g.InterpolationMode = InterpolationMode.HighQualityBicubic
                                 g.DrawImage(originalImage, New Rectangle(0, 0, targetWidth, targetHeight))
                             End Using
+                            originalImage.Dispose()
                             ' Lưu vào Dictionary
                             imageDict(controlName) = resizedImage ' Sử dụng resizedImage thay vì originalImage
                         End Using
@@ -778,6 +784,10 @@ Public Class XmlToFormGenerator
     ''' which is why callers test for Nothing.
     ''' </summary>
     Dim visibleControl As String()
+    ''' <summary>
+    ''' Names of the controls that the build left hidden: saved hidden, in the toolbar band or lamps.
+    ''' </summary>
+    Private hiddenAtBuild As New List(Of String)
     Dim isVisible As Boolean = False
     Public Sub SaveInitialState()
         initialControlStates.Clear()
@@ -785,8 +795,8 @@ Public Class XmlToFormGenerator
             Dim isVisibleControl As Boolean = True
             ' SaveInitialState runs before the form is shown, and until then Visible reads False
             ' for every control. The saved visibility therefore comes from the visibleControl
-            ' list, not from ctrl.Visible.
-            If visibleControl IsNot Nothing AndAlso visibleControl.Contains(ctrl.Name) Then
+            ' and hiddenAtBuild lists, not from ctrl.Visible.
+            If (visibleControl IsNot Nothing AndAlso visibleControl.Contains(ctrl.Name)) OrElse hiddenAtBuild.Contains(ctrl.Name) Then
                 isVisibleControl = False
             End If
             initialControlStates(ctrl.Name) = New ControlState With {

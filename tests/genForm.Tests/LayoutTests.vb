@@ -23,7 +23,8 @@ Public Class LayoutTests
                      Values(Control(layout, "HD_TOKNM"), "Type", "LocationX", "LocationY", "SizeW", "SizeH", "Text", "Frame", "BackColorR", "BackColorG", "BackColorB"))
         Assert.Equal({"GroupBox", "TP_HEAD"}, Values(Control(layout, "PNL_HEAD"), "Type", "Frame"))
         Assert.Equal({"TextBox", "Arial", "10", "Window"}, Values(Control(layout, "HD_TOKCD"), "Type", "FontName", "FontSize", "BackColorR"))
-        Assert.Equal("Button", Control(layout, "BTN_SEARCH").Element("Type").Value)
+        Assert.Equal({"Button", "Button"}, {Control(layout, "BTN_SEARCH").Element("Type").Value, Control(layout, "TB_CLOSE").Element("Type").Value})
+        Assert.True(processor.haveToolbar)
         Assert.Equal({"TB_CLOSE|1|Close", "TB_SAVE|2|Save"}, processor.toolStripButtons.Select(Function(b) $"{b.Name}|{b.tag}|{b.Text}"))
         Assert.Equal({"MN_MAIN", "MN_FILE", "MN_HELP"}, {processor.menuStripName}.Concat(processor.menuItemsList))
     End Sub
@@ -68,12 +69,31 @@ Public Class LayoutTests
         Press(form, Keys.Control Or Keys.H)
         Assert.Equal({False, True}, {Find(form, "HD_BAND").Visible, Find(form, "HD_HIDDEN").Visible})
         Assert.Equal(Color.BlueViolet, Find(form, "HD_HIDDEN").BackColor)
+        ' F4 brings back the layout as built, though there is no status bar to clear.
+        Press(form, Keys.F4)
+        Assert.Equal({False, True, False}, {Find(form, "HD_BAND").Visible, Find(form, "HD_INPANEL").Visible, Find(form, "HD_HIDDEN").Visible})
         form.Close()
 
         form = Preview(lines.Skip(1).ToArray())
         form.Show()
         Assert.True(Find(form, "HD_BAND").Visible)
         form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CaptionsOnTwoLinesAndFractionalFontSizesReadTheSameOnAnyCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim form As Form = Preview(
+                "Me.HD_TWO = New System.Windows.Forms.Label()",
+                "Me.HD_TWO.Font = New System.Drawing.Font(""Arial"", 9.75!)",
+                "Me.HD_TWO.Text = ""First"" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & ""Second""")
+
+            Assert.Equal(("First" & vbLf & "Second", 10.0F), (Find(form, "HD_TWO").Text, Find(form, "HD_TWO").Font.Size))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
