@@ -29,17 +29,19 @@ Module Module1
         resxFilePath = "D:\NET\WND\SKAETZZ.resX"
 
         ' Tiếp nhận giá trị từ dgv (nếu có)
-        PRGID = args(0)
+        If args.Length >= 10 Then
+            PRGID = args(0)
 
-        filePath = args(1)
-        outputXmlPath = args(2)
-        resxFilePath = args(3)
-        Schema = args(4)
-        Host = args(5)
-        Pass = args(6)
-        Service = args(7)
-        Port = args(8)
-        NetPath = args(9)
+            filePath = args(1)
+            outputXmlPath = args(2)
+            resxFilePath = args(3)
+            Schema = args(4)
+            Host = args(5)
+            Pass = args(6)
+            Service = args(7)
+            Port = args(8)
+            NetPath = args(9)
+        End If
 
         ' Kiểm tra file tồn tại trước khi xử lý
         If Not File.Exists(filePath) Then

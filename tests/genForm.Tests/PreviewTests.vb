@@ -28,6 +28,13 @@ Public Class PreviewTests
     End Sub
 
     <Fact>
+    Public Sub StartWithoutArgumentsLooksForTheBuiltInDesignerFile()
+        Module1.Main({})
+
+        Assert.Equal(("SKAETZZ", "D:\NET\WND\SKAETZZ.DESIGNER.VB"), (Module1.PRGID, Module1.filePath))
+    End Sub
+
+    <Fact>
     Public Sub ClicksShowDetailsOfControlsToolbarButtonsMenuItemsAndGroupBoxes()
         StartGenForm("SKAETZZ",
             Sub(preview)
