@@ -8,6 +8,7 @@ INSERT INTO UNTWND VALUES ('HINCD.F', 'WLS_LIST');
 INSERT INTO UNTDIC VALUES ('WLS_LIST', 'General list window');
 INSERT INTO PRGSCR VALUES ('SKAETZZ', 'FR_SSSMAIN', 'SKAETZZ', 'Estimate entry'),
     ('SKAETZZ', 'FR_SUB1', 'SKTOKMS', 'Customer sub screen');
-INSERT INTO KOUMOKU VALUES ('TOKCD', 'Customer code', 'TOKUISAKI CODE', 'X', 'C', 6, 6, '999999', 'TOKMTA', 'Customer key');
+INSERT INTO KOUMOKU VALUES ('TOKCD', 'Customer code', 'TOKUISAKI CODE', 'X', 'C', 6, 6, '999999', 'TOKMTA', 'Customer key'),
+    ('HINCD', 'Item code', 'HINMOKU CODE', 'X', 'C', 8, 8, NULL, NULL, NULL);
 INSERT INTO ITMREL VALUES ('SKAETZZ', 'FR_SSSMAIN', 'TOKCD', 'FR_SSSMAIN', 'TOKNM'),
     ('SKAETZZ', 'FR_SUB1', 'CUSTNO', 'FR_SSSMAIN', 'TOKCD');

@@ -91,27 +91,27 @@ Public Class details
             'DBD
             If dtItemName IsNot Nothing AndAlso dtItemName.Rows.Count > 0 Then
                 '項目名称
-                HD_ITEMNAME.Text = dtItemName.Rows(0).Item(1)
+                HD_ITEMNAME.Text = dtItemName.Rows(0).Item(1).ToString
                 '項目名
                 HD_DBID.Text = dtItemName.Rows(0).Item(0)
                 ' The Item(n) indexes follow the column order of the SELECT in GetItemName, so
                 ' reordering that column list changes what each box shows. Column 5 is not
-                ' displayed.
-                HD_DBNAME.Text = dtItemName.Rows(0).Item(1)
+                ' displayed. ToString shows a NULL column as an empty box.
+                HD_DBNAME.Text = dtItemName.Rows(0).Item(1).ToString
                 '項目名(カナ)
-                HD_DBKATA.Text = dtItemName.Rows(0).Item(2)
+                HD_DBKATA.Text = dtItemName.Rows(0).Item(2).ToString
                 '項目タイプ
-                HD_DBTYPE.Text = dtItemName.Rows(0).Item(3)
+                HD_DBTYPE.Text = dtItemName.Rows(0).Item(3).ToString
                 '項目種類
-                HD_DBKIND.Text = dtItemName.Rows(0).Item(4)
+                HD_DBKIND.Text = dtItemName.Rows(0).Item(4).ToString
                 '項目長
-                HD_DBBYTE.Text = dtItemName.Rows(0).Item(6)
+                HD_DBBYTE.Text = dtItemName.Rows(0).Item(6).ToString
                 '書式
-                HD_DBFORMAT.Text = dtItemName.Rows(0).Item(7)
+                HD_DBFORMAT.Text = dtItemName.Rows(0).Item(7).ToString
                 '参照項目
-                HD_DBREF.Text = dtItemName.Rows(0).Item(8)
+                HD_DBREF.Text = dtItemName.Rows(0).Item(8).ToString
                 '備考
-                HD_DBNOTE.Text = dtItemName.Rows(0).Item(9)
+                HD_DBNOTE.Text = dtItemName.Rows(0).Item(9).ToString
             Else
                 HD_ITEMNAME.Text = "Not Found"
 

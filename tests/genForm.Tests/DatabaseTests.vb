@@ -18,6 +18,10 @@ Public Class DatabaseTests
                 Click(Find(preview, "HD_TOKNM"))
                 Assert.Equal({"Not Found", "--", "--"}, {"HD_ITEMNAME", "HD_DBID", "HD_DBNOTE"}.Select(Function(n) Find(details, n).Text))
                 Assert.Equal({"画面|TOKCD|画面|TOKNM"}, Rows(details, "GRID_IRT"))
+
+                ' HINCD's row leaves its format, reference item and note empty.
+                Click(Find(preview, "BD_HINCD_0"))
+                Assert.Equal({"Item code", "8", "", "", ""}, {"HD_ITEMNAME", "HD_DBBYTE", "HD_DBFORMAT", "HD_DBREF", "HD_DBNOTE"}.Select(Function(n) Find(details, n).Text))
             End Sub)
     End Sub
 
