@@ -120,8 +120,10 @@ Public Class FormGridView
                 }.GenerateForm()
 
             Application.EnableVisualStyles()
-            ' ShowDialog blocks until the preview closes, so one preview is open at a time.
+            ' ShowDialog blocks until the preview closes, so one preview is open at a time. A
+            ' closed dialog is only hidden, so it is disposed here.
             form.ShowDialog()
+            form.Dispose()
 
         End If
     End Sub
