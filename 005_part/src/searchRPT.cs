@@ -13,8 +13,13 @@ class searchRPT
         string searchText = "";
         string outputFileName = "";
 
-        // Expects exactly three arguments: the list file, the search text and the output path.
-        // Fewer throws before the try block, so nothing is caught or printed.
+        // Expects three arguments: the list file, the search text and the output path.
+        if (args.Length < 3)
+        {
+            Console.WriteLine("Usage: searchRPT.exe listFile searchText outputJson");
+            Environment.ExitCode = 1;
+            return;
+        }
         sourceFolder = args[0];
         searchText = args[1];
         outputFileName = args[2];
@@ -38,9 +43,11 @@ class searchRPT
             //3) 1件ずつ処理
             foreach (var rptFilePath in rptFiles)
             {
-                    // Load throws for a file that cannot be opened; the catch below then ends the
-                    // whole run, and no JSON file is written.
-                    ReportDocument report = new ReportDocument();
+                ReportDocument report = new ReportDocument();
+                try
+                {
+                    // Load throws for a file that cannot be opened; that report is marked as an
+                    // error, the run goes on and the exit code tells of the failure.
                     report.Load(rptFilePath);
 
                     searchResults.AddRange(SearchTextObjects(report, rptFilePath, searchText, out CHK));
@@ -58,12 +65,20 @@ class searchRPT
                     {
                         Console.WriteLine(rptFilePath + "  -> --");
                     }
-
+                }
+                catch (Exception ex)
+                {
+                    Console.WriteLine(rptFilePath + "  -> Error: " + ex.Message);
+                    Environment.ExitCode = 1;
+                }
+                finally
+                {
                     // Close and Dispose release the engine's handle on each report before the next
-                    // one is loaded; they are skipped when a search throws.
+                    // one is loaded, also when a search throws.
                     report.Close();
                     report.Dispose();
                 }
+            }
 
             // JSONファイルとして保存
             string json = JsonConvert.SerializeObject(searchResults, Formatting.Indented);
@@ -74,6 +89,7 @@ class searchRPT
         catch (Exception ex)
         {
             Console.WriteLine("Error" + ex.Message);
+            Environment.ExitCode = 1;
         }
     }
     /// <summary>

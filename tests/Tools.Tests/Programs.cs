@@ -5,9 +5,14 @@ using Xunit;
 
 [assembly: CollectionBehavior(DisableTestParallelization = true)]
 
-/// <summary>Runs a tool's own Main, as its users start it, and hands back what it printed.</summary>
+/// <summary>
+/// Runs a tool's own Main, as its users start it, and hands back what it printed; the exit code
+/// it set is kept in ExitCode, and the test host's own is put back to 0.
+/// </summary>
 static class Programs
 {
+    public static int ExitCode;
+
     public static string Run(string assembly, string type, params string[] args)
     {
         MethodInfo main = Assembly.Load(assembly).GetType(type)
@@ -22,6 +27,8 @@ static class Programs
         finally
         {
             Console.SetOut(console);
+            ExitCode = Environment.ExitCode;
+            Environment.ExitCode = 0;
         }
         return output.ToString();
     }

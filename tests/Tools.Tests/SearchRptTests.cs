@@ -82,14 +82,16 @@ public class SearchRptTests
     }
 
     [Fact]
-    public void AReportThatCannotBeReadStopsTheRunWithoutOutput()
+    public void AReportThatCannotBeReadIsMarkedAndTheOthersStillWritten()
     {
         string folder = Programs.NewFolder();
-        string list = Write(folder, "list.txt", Path.Combine(folder, "missing.rpt"));
+        string missing = Path.Combine(folder, "missing.rpt");
 
-        string output = Programs.Run("searchRPT", "searchRPT", list, "HINCD", Path.Combine(folder, "out.json"));
+        JArray found = Search(folder, missing + "\n" + Orders(folder), "HINCD", out string output);
 
-        Assert.StartsWith("Error", output);
-        Assert.False(File.Exists(Path.Combine(folder, "out.json")));
+        Assert.StartsWith(missing + "  -> Error: ", output);
+        Assert.EndsWith("ORDERS.rpt  -> ○", output.TrimEnd());
+        Assert.Equal(6, found.Count);
+        Assert.Equal(1, Programs.ExitCode);
     }
 }
