@@ -13,10 +13,10 @@ class Program
         // IndexOutOfRangeException and is not caught by the handler below.
         string pathReport = args[0];
         string pathOutput = args[1];
+        ReportDocument report = new ReportDocument();
         try
         {
             // Tải report
-            ReportDocument report = new ReportDocument();
             report.Load(pathReport);
 
             List<dynamic> componentList = new List<dynamic>();
@@ -202,16 +202,18 @@ class Program
 
             // ✅ Hiển thị kết quả
             Console.WriteLine("Xuất thông tin thành công: " + pathOutput);
-
-            // Giải phóng
-            report.Close();
-            report.Dispose();
         }
         catch (System.Exception ex)
         {
-            // Only the message is printed and Main returns normally, so the process exit code does
-            // not signal the failure.
+            // The message is printed and the exit code signals the failure.
             Console.WriteLine($"Lỗi: {ex.Message}");
+            Environment.ExitCode = 1;
+        }
+        finally
+        {
+            // Giải phóng
+            report.Close();
+            report.Dispose();
         }
     }
 
