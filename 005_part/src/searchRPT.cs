@@ -9,10 +9,6 @@ class searchRPT
 {
     static void Main(string[] args)
     {
-        string sourceFolder = "";
-        string searchText = "";
-        string outputFileName = "";
-
         // Expects three arguments: the list file, the search text and the output path.
         if (args.Length < 3)
         {
@@ -20,27 +16,27 @@ class searchRPT
             Environment.ExitCode = 1;
             return;
         }
-        sourceFolder = args[0];
-        searchText = args[1];
-        outputFileName = args[2];
+        string listFile = args[0];
+        string searchText = args[1];
+        string outputFileName = args[2];
 
         // Each flag is overwritten for every report by its search method, so the hit marker
         // reflects the current file only.
-        bool CHK = false;
-        bool CHK2 = false;
-        bool CHK3 = false;
-        bool CHK4 = false;
+        bool foundInText = false;
+        bool foundInField = false;
+        bool foundInFormula = false;
+        bool foundInSummary = false;
         List<SearchResult> searchResults = new List<SearchResult>();
         try
         {
             // Paths come from a list file, not a folder scan; Distinct ignores case, so the same
             // report listed twice in different casing is opened only once.
             var rptFiles =
-                EnumerateRptsFromListFile(sourceFolder)
+                EnumerateRptsFromListFile(listFile)
                 .Distinct(StringComparer.OrdinalIgnoreCase)
                 .ToList();
 
-            //3) 1件ずつ処理
+            // 1件ずつ処理
             foreach (var rptFilePath in rptFiles)
             {
                 ReportDocument report = new ReportDocument();
@@ -50,14 +46,14 @@ class searchRPT
                     // error, the run goes on and the exit code tells of the failure.
                     report.Load(rptFilePath);
 
-                    searchResults.AddRange(SearchTextObjects(report, rptFilePath, searchText, out CHK));
-                    searchResults.AddRange(SearchFieldObjects(report, rptFilePath, searchText, out CHK2));
-                    searchResults.AddRange(SearchFormulaFieldObjects(report, rptFilePath, searchText, out CHK3));
-                    searchResults.AddRange(SearchSummaryFields(report, rptFilePath, searchText, out CHK4));
+                    searchResults.AddRange(SearchTextObjects(report, rptFilePath, searchText, out foundInText));
+                    searchResults.AddRange(SearchFieldObjects(report, rptFilePath, searchText, out foundInField));
+                    searchResults.AddRange(SearchFormulaFieldObjects(report, rptFilePath, searchText, out foundInFormula));
+                    searchResults.AddRange(SearchSummaryFields(report, rptFilePath, searchText, out foundInSummary));
 
                     // "○" marks a file with at least one hit in any of the four searches; "--"
                     // marks a file with none.
-                    if (CHK || CHK2 || CHK3 || CHK4)
+                    if (foundInText || foundInField || foundInFormula || foundInSummary)
                     {
                         Console.WriteLine(rptFilePath + "  -> ○");
                     }
@@ -109,10 +105,10 @@ class searchRPT
                 yield return p;
         }
     }
-    private static List<SearchResult> SearchTextObjects(ReportDocument report, string fileName, string searchText, out bool CHK)
+    private static List<SearchResult> SearchTextObjects(ReportDocument report, string fileName, string searchText, out bool found)
     {
         List<SearchResult> results = new List<SearchResult>();
-        CHK = false;
+        found = false;
         foreach (CrystalDecisions.CrystalReports.Engine.Section section in report.ReportDefinition.Sections)
         {
             foreach (ReportObject reportObject in section.ReportObjects)
@@ -130,7 +126,7 @@ class searchRPT
                     // here.
                     if (!string.IsNullOrEmpty(textObject.Text) && textObject.Text.Contains(searchText))
                     {
-                        CHK = true;
+                        found = true;
                         results.Add(new SearchResult
                         {
                             FileName = Path.GetFileName(fileName),
@@ -152,10 +148,10 @@ class searchRPT
         }
         return results;
     }
-    private static List<SearchResult> SearchFieldObjects(ReportDocument report, string fileName, string searchText, out bool CHK)
+    private static List<SearchResult> SearchFieldObjects(ReportDocument report, string fileName, string searchText, out bool found)
     {
         List<SearchResult> results = new List<SearchResult>();
-        CHK = false;
+        found = false;
         foreach (CrystalDecisions.CrystalReports.Engine.Section section in report.ReportDefinition.Sections)
         {
             foreach (ReportObject reportObject in section.ReportObjects)
@@ -164,22 +160,22 @@ class searchRPT
                 // goes into FoundText while FormulaName goes into Item.
                 if (reportObject is FieldObject && ((FieldObject)reportObject).DataSource is DatabaseFieldDefinition)
                 {
-                    FieldObject textObject = (FieldObject)reportObject;
-                    if (!string.IsNullOrEmpty(textObject.DataSource.FormulaName) && textObject.DataSource.FormulaName.Contains(searchText))
+                    FieldObject fieldObject = (FieldObject)reportObject;
+                    if (!string.IsNullOrEmpty(fieldObject.DataSource.FormulaName) && fieldObject.DataSource.FormulaName.Contains(searchText))
                     {
-                        CHK = true;
+                        found = true;
                         results.Add(new SearchResult
                         {
                             FileName = Path.GetFileName(fileName),
                             ItemType = "Field",
-                            Item = textObject.DataSource.FormulaName,
-                            FoundText = textObject.DataSource.Name,
-                            FontName = textObject.Font.Name,
-                            Alignment = textObject.ObjectFormat.HorizontalAlignment.ToString(),
+                            Item = fieldObject.DataSource.FormulaName,
+                            FoundText = fieldObject.DataSource.Name,
+                            FontName = fieldObject.Font.Name,
+                            Alignment = fieldObject.ObjectFormat.HorizontalAlignment.ToString(),
                             GroupName = section.Name,
                             GroupField = GetGroupFieldBySection(section.Name, report),
                             SuppressInSection = section.SectionFormat.EnableSuppress,
-                            SuppressInItem = textObject.ObjectFormat.EnableSuppress,
+                            SuppressInItem = fieldObject.ObjectFormat.EnableSuppress,
                             FilePath = fileName
                         });
                     }
@@ -194,10 +190,10 @@ class searchRPT
     /// Covers formula field objects placed in sections; a formula that appears on no section is
     /// never visited.
     /// </summary>
-    private static List<SearchResult> SearchFormulaFieldObjects(ReportDocument report, string fileName, string searchText, out bool CHK)
+    private static List<SearchResult> SearchFormulaFieldObjects(ReportDocument report, string fileName, string searchText, out bool found)
     {
         List<SearchResult> results = new List<SearchResult>();
-        CHK = false;
+        found = false;
         foreach (CrystalDecisions.CrystalReports.Engine.Section section in report.ReportDefinition.Sections)
         {
             foreach (ReportObject reportObject in section.ReportObjects)
@@ -214,7 +210,7 @@ class searchRPT
                         if ((!string.IsNullOrEmpty(formulaField.Text) && formulaField.Text.Contains(searchText)) ||
                             (!string.IsNullOrEmpty(formulaField.Name) && formulaField.Name.Contains(searchText)))
                         {
-                            CHK = true;
+                            found = true;
                             results.Add(new SearchResult
                             {
                                 FileName = Path.GetFileName(fileName),
@@ -240,10 +236,10 @@ class searchRPT
     /// Summary fields report the summary's own grouping field when it has one and fall back to the
     /// section name, unlike the other searches, which look the group up by section name.
     /// </summary>
-    private static List<SearchResult> SearchSummaryFields(ReportDocument report, string fileName, string searchText, out bool CHK)
+    private static List<SearchResult> SearchSummaryFields(ReportDocument report, string fileName, string searchText, out bool found)
     {
         List<SearchResult> results = new List<SearchResult>();
-        CHK = false;
+        found = false;
         foreach (CrystalDecisions.CrystalReports.Engine.Section section in report.ReportDefinition.Sections)
         {
             foreach (ReportObject reportObject in section.ReportObjects)
@@ -253,21 +249,21 @@ class searchRPT
                     FieldObject fieldObject = (FieldObject)reportObject;
                     if (fieldObject.DataSource is SummaryFieldDefinition)
                     {
-                        SummaryFieldDefinition formulaField = (SummaryFieldDefinition)fieldObject.DataSource;
+                        SummaryFieldDefinition summaryField = (SummaryFieldDefinition)fieldObject.DataSource;
                         // No empty check is made on FormulaName here, unlike the other searches.
-                        if (formulaField.FormulaName.Contains(searchText))
+                        if (summaryField.FormulaName.Contains(searchText))
                         {
-                            CHK = true;
+                            found = true;
                             results.Add(new SearchResult
                             {
                                 FileName = Path.GetFileName(fileName),
                                 ItemType = "Summary",
                                 Item = fieldObject.Name,
-                                FoundText = formulaField.FormulaName,
+                                FoundText = summaryField.FormulaName,
                                 FontName = fieldObject.Font.Name,
                                 Alignment = fieldObject.ObjectFormat.HorizontalAlignment.ToString(),
                                 GroupName = section.Name,
-                                GroupField = formulaField.Group?.ConditionField?.Name ?? section.Name,
+                                GroupField = summaryField.Group?.ConditionField?.Name ?? section.Name,
                                 SuppressInSection = section.SectionFormat.EnableSuppress,
                                 SuppressInItem = fieldObject.ObjectFormat.EnableSuppress,
                                 FilePath = fileName
@@ -307,7 +303,7 @@ class searchRPT
     {
         foreach (CrystalDecisions.CrystalReports.Engine.Section section in report.ReportDefinition.Sections)
         {
-            if (section.SectionFormat.EnableSuppress == true)
+            if (section.SectionFormat.EnableSuppress)
             {
                 return true;
             }
