@@ -23,12 +23,12 @@ class Program
             List<dynamic> sectionList = new List<dynamic>();
             Dictionary<string, bool> sectionSuppressDict = new Dictionary<string, bool>();
 
-            // ✅ Lấy danh sách Section trước
+            // Lấy danh sách Section trước
             foreach (CrystalDecisions.CrystalReports.Engine.Section section in report.ReportDefinition.Sections)
             {
                 // Read for every section, but only group header and group footer sections use it.
                 bool sectionSuppress = section.SectionFormat.EnableSuppress;
-                // ✅ Chỉ thêm Group Header Section và Group Footer Section vào sectionList
+                // Chỉ thêm Group Header Section và Group Footer Section vào sectionList
                 if (section.Kind == CrystalDecisions.Shared.AreaSectionKind.GroupHeader ||
                     section.Kind == CrystalDecisions.Shared.AreaSectionKind.GroupFooter)
                 {
@@ -50,7 +50,7 @@ class Program
                     }
                 }
 
-                // ✅ Duyệt qua từng Section để lấy thông tin Field
+                // Duyệt qua từng Section để lấy thông tin Field
                 foreach (CrystalDecisions.CrystalReports.Engine.ReportObject reportObject in section.ReportObjects)
 
                 {
@@ -64,8 +64,8 @@ class Program
                     string componentType = "DatabaseField";
                     string fontName = "";
                     string componentName = "";
-                    string componentValueOrigin = "";  // ✅ Đảm bảo biến này không bị xung đột
-                    string componentValue = "";        // ✅ Biến chứa giá trị formulaName
+                    string componentValueOrigin = "";  // Đảm bảo biến này không bị xung đột
+                    string componentValue = "";        // Biến chứa nội dung công thức (formulaField.Text)
 
                     if (reportObject is CrystalDecisions.CrystalReports.Engine.FieldObject)
                     {
@@ -132,9 +132,8 @@ class Program
                         fontBold = false;
                         fontItalic = false;
                         fontName = "";
-                        var lineStyle = lineObject.LineStyle;
                         // The line style is exported as the enum name, e.g. "SingleLine".
-                        componentValueOrigin = lineStyle.ToString();
+                        componentValueOrigin = lineObject.LineStyle.ToString();
 
 
                     }
@@ -149,8 +148,7 @@ class Program
                         fontBold = false;
                         fontItalic = false;
                         fontName = "";
-                        var lineBoxStyle = boxObject.LineStyle;
-                        componentValueOrigin = lineBoxStyle.ToString();
+                        componentValueOrigin = boxObject.LineStyle.ToString();
 
 
                     }
@@ -168,7 +166,7 @@ class Program
                         componentValueOrigin = "";
 
                     }
-                    // ✅ Kiểm tra nếu Field thuộc về Section bị ẩn
+                    // Kiểm tra nếu Field thuộc về Section bị ẩn
                     bool isSectionSuppressed = sectionSuppressDict.ContainsKey(section.Name) ? sectionSuppressDict[section.Name] : false;
 
 
@@ -180,7 +178,7 @@ class Program
                         Name = componentName,
                         valueOrigin = componentValueOrigin,
                         valueFormula = componentValue,
-                        Section = section.Name, // ✅ Gán đúng Section
+                        Section = section.Name, // Gán đúng Section
                         SectionSuppress = isSectionSuppressed,
                         Alignment = alignment,
                         Suppress = suppress,
@@ -195,12 +193,12 @@ class Program
                 }
             }
 
-            // ✅ Xuất JSON
+            // Xuất JSON
             string jsonOutput = JsonConvert.SerializeObject(componentList, Newtonsoft.Json.Formatting.Indented);
             // Overwrites any existing file at pathOutput.
             File.WriteAllText(pathOutput, jsonOutput);
 
-            // ✅ Hiển thị kết quả
+            // Hiển thị kết quả
             Console.WriteLine("Xuất thông tin thành công: " + pathOutput);
         }
         catch (System.Exception ex)
@@ -232,9 +230,7 @@ class Program
             string expectedGroupHeader = $"GroupHeaderSection{i + 1}";
             string expectedGroupFooter = $"GroupFooterSection{i + 1}";
 
-            bool match = sectionName == expectedGroupHeader || sectionName == expectedGroupFooter;
-
-            if (match)
+            if (sectionName == expectedGroupHeader || sectionName == expectedGroupFooter)
             {
                 return group.ConditionField.Name;
             }
@@ -242,7 +238,7 @@ class Program
 
         return "None";
     }
-    // ✅ Chuyển đổi Alignment của Crystal Reports thành Text
+    // Chuyển đổi Alignment của Crystal Reports thành Text
     static string GetAlignment(CrystalDecisions.Shared.Alignment alignment)
     {
         switch (alignment)
