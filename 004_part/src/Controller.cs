@@ -9,14 +9,11 @@ class Controller
 {
     static void Main(string[] args)
     {
-        string searchValue = "";
-        string prgPath = "";
-        string RootPath = "Y:/VISION/NET/PRG/HOST/PRG_PATH/RPT";
-
-        searchValue = "HINCD";
-        prgPath = @"C:/Users/exampleuser/Desktop/aaa/search";
+        string searchValue = "HINCD";
+        string prgPath = @"C:/Users/exampleuser/Desktop/aaa/search";
+        string rootPath = "Y:/VISION/NET/PRG/HOST/PRG_PATH/RPT";
         int maxTasks = 6;
-        string[] rptFiles = Directory.GetFiles(RootPath, "*.rpt", SearchOption.AllDirectories);
+        string[] rptFiles = Directory.GetFiles(rootPath, "*.rpt", SearchOption.AllDirectories);
         // Rounds up so six batches cover every file, e.g. 20 files gives 4 per batch; later
         // batches may then be empty, and with zero files every batch is empty.
         int splitCount = (int)Math.Ceiling((double)rptFiles.Length / maxTasks);
