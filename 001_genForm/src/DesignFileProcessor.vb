@@ -68,7 +68,7 @@ Public Class DesignFileProcessor
     Public menuStripName As String = ""
     Public menuItemsList As New List(Of String)
     Public controlsDict As New Dictionary(Of String, ControlInfo)
-    Public toolStripButtons_Tmp As New List(Of String)
+    Public toolStripButtonNames As New List(Of String)
     Public toolStripButtons As New List(Of ToolStripButtonInfo)
     ''' <summary>
     ''' Keys are every name that appears as X in "Me.X.Controls.Add(...)", that is, controls
@@ -92,10 +92,9 @@ Public Class DesignFileProcessor
         Dim locationRegex As New Regex("Me\.(\w+)\.Location\s*=\s*New System\.Drawing\.Point\(\s*(-?\d+),\s*(-?\d+)\s*\)")
         Dim sizeRegex As New Regex("Me\.(\w+)\.Size\s*=\s*New System\.Drawing\.Size\(\s*(\d+),\s*(\d+)\s*\)")
         Dim textRegex As New Regex("Me\.(\w+)\.Text\s*=\s*([^']+)", RegexOptions.Multiline)
-        Dim controlsAddRegex As New Regex("Me\.Controls\.Add\(Me\.(\w+)\)")
         Dim controlPanelRegex As New Regex("Me\.(\w+)\s*=\s*New\s*AppliTech\.Controls\.PanelSS", RegexOptions.IgnoreCase)
         Dim controlButtonSSRegex As New Regex("Me\.(\w+)\s*=\s*New\s*AppliTech\.Controls\.ButtonSS", RegexOptions.IgnoreCase)
-        Dim controlToolButtonSSRegex As New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.Forms\.ToolStripButton", RegexOptions.IgnoreCase)
+        Dim controlToolStripButtonRegex As New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.Forms\.ToolStripButton", RegexOptions.IgnoreCase)
         Dim controlToolbarRegex As New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.Forms\.ToolStrip\b", RegexOptions.IgnoreCase)
         ' Only a strip named exactly TOOLBAR is matched here; other strips go through the
         ' generic AddRange check further down.
@@ -105,19 +104,19 @@ Public Class DesignFileProcessor
         Dim tagControlRegex As New Regex("Me\.(\w+)\.Tag\s*=\s*""(.+?)""")
         Dim textControlRegex As New Regex("Me\.(\w+)\.Text\s*=\s*""(.+?)""")
         Dim visibleControlRegex As New Regex("Me\.(\w+)\.Visible\s*=\s*(True|False)", RegexOptions.IgnoreCase) ' Thêm Visible
-        Dim addConstrolsRegex As New Regex("Me\.(\w+)\.Controls\.Add\(Me\.(\w+)\)")
+        Dim addControlsRegex As New Regex("Me\.(\w+)\.Controls\.Add\(Me\.(\w+)\)")
 
 
-        Dim formWith As Integer = 0
+        Dim formWidth As Integer = 0
         Dim formHeight As Integer = 0
         Dim Title As String = ""
 
-        Dim menuStripRegexx = New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.Forms\.MenuStrip", RegexOptions.IgnoreCase)
+        Dim menuStripRegex = New Regex("Me\.(\w+)\s*=\s*New\s*System\.Windows\.Forms\.MenuStrip", RegexOptions.IgnoreCase)
 
         ' A separate first pass so the MenuStrip name is known before any Items.AddRange line
         ' is compared against it; only the first MenuStrip declaration counts.
         For Each line As String In lines
-            Dim menuStripMatch = menuStripRegexx.Match(line)
+            Dim menuStripMatch = menuStripRegex.Match(line)
             If menuStripMatch.Success Then
                 menuStripName = menuStripMatch.Groups(1).Value
                 Exit For
@@ -130,9 +129,9 @@ Public Class DesignFileProcessor
         ' its declaration. "Me.Controls.Add" for the form itself does not match, as a name is
         ' required between "Me." and ".Controls".
         For Each line As String In lines
-            Dim controlsAddRegexx As New Regex("Me\.(\w+)\.Controls\.Add\(Me\.(\w+)\)", RegexOptions.IgnoreCase)
+            Dim containerRegex As New Regex("Me\.(\w+)\.Controls\.Add\(Me\.(\w+)\)", RegexOptions.IgnoreCase)
 
-            Dim match As Match = controlsAddRegexx.Match(line)
+            Dim match As Match = containerRegex.Match(line)
             Dim panelName As String = match.Groups(1).Value
             If match.Success AndAlso Not controlsDictPANEL.ContainsKey(panelName) Then
                 controlsDictPANEL(panelName) = New ControlInfo() With {.Name = panelName, .Type = ""}
@@ -143,7 +142,7 @@ Public Class DesignFileProcessor
 
         For Each line As String In lines
             Dim Match As Match
-            Match = controlToolButtonSSRegex.Match(line)
+            Match = controlToolStripButtonRegex.Match(line)
             If Match.Success Then
                 Dim name = Match.Groups(1).Value
                 Dim type = Match.Groups(2).Value
@@ -177,7 +176,7 @@ Public Class DesignFileProcessor
             Match = toolStripItemsAddRangeRegex.Match(line)
             If Match.Success Then
                 For Each item As String In Match.Groups(1).Value.Split(","c) ' Phân tách danh sách nút
-                    toolStripButtons_Tmp.Add(item.Trim().Replace("Me.", "").Replace("}", "")) ' Loại bỏ "Me." hoặc "}"
+                    toolStripButtonNames.Add(item.Trim().Replace("Me.", "").Replace("}", "")) ' Loại bỏ "Me." hoặc "}"
                 Next
 
                 ' Lưu trữ thứ bậc nút
@@ -193,25 +192,25 @@ Public Class DesignFileProcessor
                     ' Text and Visible may be assigned anywhere; a later assignment overwrites
                     ' an earlier one. The quoted value must be non-empty, so Tag = "" is not
                     ' captured and the tag ends up "".
-                    If Match.Success AndAlso toolStripButtons_Tmp.Contains(Match.Groups(1).Value) Then
+                    If Match.Success AndAlso toolStripButtonNames.Contains(Match.Groups(1).Value) Then
                         buttonMenuLevels(Match.Groups(1).Value) = Match.Groups(2).Value
                     End If
 
                     ' Kiểm tra và lưu Text
                     Match = textControlRegex.Match(lineLevel)
-                    If Match.Success AndAlso toolStripButtons_Tmp.Contains(Match.Groups(1).Value) Then
+                    If Match.Success AndAlso toolStripButtonNames.Contains(Match.Groups(1).Value) Then
                         buttonTexts(Match.Groups(1).Value) = Match.Groups(2).Value
                     End If
 
                     ' Kiểm tra và lưu Visible
                     Match = visibleControlRegex.Match(lineLevel)
-                    If Match.Success AndAlso toolStripButtons_Tmp.Contains(Match.Groups(1).Value) Then
+                    If Match.Success AndAlso toolStripButtonNames.Contains(Match.Groups(1).Value) Then
                         buttonVisibility(Match.Groups(1).Value) = Match.Groups(2).Value
                     End If
                 Next
 
                 ' Sắp xếp và thêm thứ bậc, tag vào danh sách toolStripButtons
-                For Each buttonName As String In toolStripButtons_Tmp
+                For Each buttonName As String In toolStripButtonNames
                     Dim tagLevel As String = If(buttonMenuLevels.ContainsKey(buttonName), buttonMenuLevels(buttonName), "")
                     Dim text As String = If(buttonTexts.ContainsKey(buttonName), buttonTexts(buttonName), "")
                     Dim visible As String = If(buttonVisibility.ContainsKey(buttonName), buttonVisibility(buttonName), "")
@@ -282,16 +281,16 @@ Public Class DesignFileProcessor
             End If
 
             ' Kiểm tra dòng khai báo menu items
-            Dim toolStripItemsAddRangeRegexx As New Regex("Me\.(\w+)\.Items\.AddRange\(New System\.Windows\.Forms\.ToolStripItem\(\)\s*\{(.+?)\}\)")
-            Match = toolStripItemsAddRangeRegexx.Match(line)
+            Dim itemsAddRangeRegex As New Regex("Me\.(\w+)\.Items\.AddRange\(New System\.Windows\.Forms\.ToolStripItem\(\)\s*\{(.+?)\}\)")
+            Match = itemsAddRangeRegex.Match(line)
 
             ' The toolbar uses the same statement shape, so the owner name must equal
             ' menuStripName. With no MenuStrip in the file menuStripName stays "", which \w+
             ' can never match, and the list stays empty.
             If Match.Success Then
-                Dim menuStripNamee = Match.Groups(1).Value  ' Lấy tên MenuStrip
+                Dim ownerName = Match.Groups(1).Value  ' Lấy tên MenuStrip
                 Dim menuItems = Match.Groups(2).Value.Split(","c)  ' Lấy danh sách các menu items
-                If menuStripNamee = menuStripName Then
+                If ownerName = menuStripName Then
                     For Each item As String In menuItems
                         menuItemsList.Add(item.Trim().Replace("Me.", ""))  ' Thêm tên menu item vào danh sách
                     Next
@@ -329,7 +328,6 @@ Public Class DesignFileProcessor
             ' size leaves Width and Height at 0.
             If Match.Success AndAlso controlsDict.ContainsKey(Match.Groups(1).Value) Then
                 Dim name = Match.Groups(1).Value
-                Dim x = Match.Groups(2).Value
                 Dim ctrl As ControlInfo
                 If controlsDict.TryGetValue(name, ctrl) Then
                     ctrl.X = CInt(Match.Groups(2).Value)
@@ -342,7 +340,6 @@ Public Class DesignFileProcessor
             Match = sizeRegex.Match(line)
             If Match.Success AndAlso controlsDict.ContainsKey(Match.Groups(1).Value) Then
                 Dim name = Match.Groups(1).Value
-                Dim width = Match.Groups(2).Value
 
                 Dim ctrl As ControlInfo
                 If controlsDict.TryGetValue(name, ctrl) Then
@@ -356,7 +353,6 @@ Public Class DesignFileProcessor
             Match = visibleControlRegex.Match(line)
             If Match.Success AndAlso controlsDict.ContainsKey(Match.Groups(1).Value) Then
                 Dim name = Match.Groups(1).Value
-                Dim visible = Match.Groups(2).Value ' Lưu giá trị True hoặc False
 
                 Dim ctrl As ControlInfo
                 If controlsDict.TryGetValue(name, ctrl) Then
@@ -512,18 +508,17 @@ Public Class DesignFileProcessor
             End If
 
             ' Kiểm tra thêm vào Panel
-            Match = addConstrolsRegex.Match(line)
+            Match = addControlsRegex.Match(line)
             ' Group 1 is the container and group 2 the added control; the container's name
             ' goes into the child's frame, and the container itself must be in controlsDict.
             ' Controls added straight to the form keep frame Nothing.
             If Match.Success AndAlso controlsDict.ContainsKey(Match.Groups(1).Value) Then
-                Dim panel = Match.Groups(1).Value
-                Dim parent = Match.Groups(2).Value
+                Dim child = Match.Groups(2).Value
 
                 Dim ctrl As ControlInfo
-                If controlsDict.TryGetValue(parent, ctrl) Then
+                If controlsDict.TryGetValue(child, ctrl) Then
                     ctrl.frame = Match.Groups(1).Value
-                    controlsDict(parent) = ctrl
+                    controlsDict(child) = ctrl
                 End If
             End If
 
@@ -532,7 +527,7 @@ Public Class DesignFileProcessor
             ' ClientSize, not Size, so width and height exclude border and title bar. Both
             ' stay 0 if the line is absent; the last match wins.
             If Match.Success Then
-                formWith = Convert.ToInt32(Match.Groups(1).Value)
+                formWidth = Convert.ToInt32(Match.Groups(1).Value)
                 formHeight = Convert.ToInt32(Match.Groups(2).Value)
             End If
 
@@ -552,7 +547,7 @@ Public Class DesignFileProcessor
                          New XElement("Form",
                                       New XElement("Prgid", prgID),
                                       New XElement("Title", Title),
-                                      New XElement("SizeW", formWith),
+                                      New XElement("SizeW", formWidth),
                                       New XElement("SizeH", formHeight)),
                          controlsDict.Select(Function(control) New XElement("Control",
                         New XElement("Name", control.Value.Name),

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection.Emit
 Imports Oracle.ManagedDataAccess.Client
 Module Module1
 
@@ -75,15 +74,15 @@ Module Module1
     Public Function ReadObjFromSMR(inPath As String, inPRGID As String) As Dictionary(Of String, String)
         ' The .smr file sits two folders above inPath: D:\NET\LIB\UNT\UNT_F gives
         ' D:\NET\LIB\GEN\SMR\SKAETZZ.smr.
-        Dim NetPathCha = Directory.GetParent(Directory.GetParent(inPath).FullName).FullName
+        Dim smrPath = Directory.GetParent(Directory.GetParent(inPath).FullName).FullName
         Dim result As New Dictionary(Of String, String)
-        NetPathCha = $"{NetPathCha}\GEN\SMR\{Trim(inPRGID)}.smr"
+        smrPath = $"{smrPath}\GEN\SMR\{Trim(inPRGID)}.smr"
 
         ' ReadLines throws FileNotFoundException when the file is absent.
-        For Each line As String In File.ReadLines(NetPathCha)
+        For Each line As String In File.ReadLines(smrPath)
             Dim trimmedLine As String = line.Trim()
             ' Kiểm tra nếu dòng bắt đầu bằng "Obj = hoặc vObj = hoặc MaxDetails ="
-            If trimmedLine.StartsWith("MaxDetails =") Or trimmedLine.StartsWith("Obj =") Or trimmedLine.StartsWith($"vObj =") Then
+            If trimmedLine.StartsWith("MaxDetails =") Or trimmedLine.StartsWith("Obj =") Or trimmedLine.StartsWith("vObj =") Then
                 ' Xác định dữ liệu sau dấu "="
                 Dim data As String
                 If (trimmedLine.StartsWith("Obj =")) Then
