@@ -1,13 +1,8 @@
 Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports System.Xml.Linq
-Imports System.Data.OleDb
-Imports System.Security.Cryptography
 Imports System.IO
-Imports System.Drawing.Imaging
-Imports System.Drawing.Text
 Imports System.Xml
-Imports System.Net.Security
 Imports Oracle.ManagedDataAccess.Client
 Imports System.Drawing.Drawing2D
 
@@ -18,7 +13,7 @@ Imports System.Drawing.Drawing2D
 ''' </summary>
 Public Class XmlToFormGenerator
     Private ReadOnly xmlPath As String
-    Private haveToolbar As String
+    Private haveToolbar As Boolean
     Private resxFilePath As String
     Private menuStripName As String = ""
     Dim menuItemsList As New List(Of String)
@@ -91,35 +86,35 @@ Public Class XmlToFormGenerator
         Dim tabPages As New Dictionary(Of String, TabPage)()
         Dim groupBoxes As New Dictionary(Of String, GroupBox)
         Dim menuStrips As New Dictionary(Of String, MenuStrip)()
-        Dim tripMenuItem As New Dictionary(Of String, ToolStripMenuItem)
-        Dim ToolStrip1 As New ToolStrip()
-        Dim ToolStripPanel As New Panel()
+        Dim toolStripMenuItems As New Dictionary(Of String, ToolStripMenuItem)
+        Dim toolbarStrip As New ToolStrip()
+        Dim toolbarPanel As New Panel()
         If controlsDict.TryGetValue("TOOLBAR", toolbarControl) Then
-            Dim toolbarHeight As Integer = 0
+            Dim toolbarWidth As Integer = 0
             ' A TOOLBAR width of 0 makes the bar span the form width.
             If toolbarControl.Width = 0 Then
-                toolbarHeight = formWidth
+                toolbarWidth = formWidth
             Else
-                toolbarHeight = toolbarControl.Width
+                toolbarWidth = toolbarControl.Width
             End If
 
-            ToolStrip1.Name = toolbarControl.Name
-            ToolStrip1.Location = New Point(0, 0)
-            ToolStrip1.Size = New Size(toolbarHeight, 46)
-            ToolStrip1.BackColor = Color.FromArgb(CInt(toolbarControl.BackColorR), CInt(toolbarControl.BackColorG), CInt(toolbarControl.BackColorB))
+            toolbarStrip.Name = toolbarControl.Name
+            toolbarStrip.Location = New Point(0, 0)
+            toolbarStrip.Size = New Size(toolbarWidth, 46)
+            toolbarStrip.BackColor = Color.FromArgb(CInt(toolbarControl.BackColorR), CInt(toolbarControl.BackColorG), CInt(toolbarControl.BackColorB))
 
             ' Dock None and AutoSize False keep the strip at exactly the size set above instead of
             ' letting it size itself.
-            ToolStrip1.Dock = DockStyle.None
-            ToolStrip1.AutoSize = False
+            toolbarStrip.Dock = DockStyle.None
+            toolbarStrip.AutoSize = False
 
-            ToolStripPanel.Name = "ToolStripPanel"
-            ToolStripPanel.Location = New Point(toolbarControl.X, toolbarControl.Y)
-            ToolStripPanel.Size = New Size(toolbarHeight, 46)
-            ToolStripPanel.BackColor = ToolStrip1.BackColor
-            ToolStripPanel.Controls.Add(ToolStrip1)
+            toolbarPanel.Name = "ToolStripPanel"
+            toolbarPanel.Location = New Point(toolbarControl.X, toolbarControl.Y)
+            toolbarPanel.Size = New Size(toolbarWidth, 46)
+            toolbarPanel.BackColor = toolbarStrip.BackColor
+            toolbarPanel.Controls.Add(toolbarStrip)
 
-            ToolStripPanel.SendToBack()
+            toolbarPanel.SendToBack()
             haveToolbar = True
         Else
             haveToolbar = False
@@ -138,21 +133,19 @@ Public Class XmlToFormGenerator
                 ' empty dictionary when the file is missing, so any such button then fails.
                 newButton.Image = resxData($"{button.Name}.Image")
                 newButton.ImageAlign = ContentAlignment.TopCenter
-                newButton.Text = CStr(512)
                 newButton.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
                 newButton.TextImageRelation = TextImageRelation.ImageAboveText
                 newButton.Text = button.Text
-                Dim strWidth As Integer = TextRenderer.MeasureText(newButton.Text, newButton.Font).Width
                 newButton.AutoSize = True
                 newButton.ImageScaling = ToolStripItemImageScaling.None
                 If Trim(button.Visible) <> "" Then
                     newButton.Visible = button.Visible
                 End If
-                ToolStrip1.Items.Add(newButton)
+                toolbarStrip.Items.Add(newButton)
 
-                ToolStrip1.SendToBack()
-                ' Menu_Click, added first, does nothing; MENU1_Click opens the details window.
-                AddHandler newButton.Click, AddressOf MENU1_Click
+                toolbarStrip.SendToBack()
+                ' Menu_Click, added first, does nothing; ToolbarButton_Click opens the details window.
+                AddHandler newButton.Click, AddressOf ToolbarButton_Click
                 buttonSpace += newButton.Width + 2
             End If
 
@@ -239,13 +232,13 @@ Public Class XmlToFormGenerator
                 Dim height As Integer = Convert.ToInt32(node.SelectSingleNode("SizeH")?.InnerText)
                 Dim textMenu As String = node.SelectSingleNode("Text")?.InnerText
                 If (menu = name AndAlso type = "ToolStripMenuItem") Then
-                    Dim itemMenustrip As New ToolStripMenuItem With {
+                    Dim menuStripItem As New ToolStripMenuItem With {
                         .Name = name, .Size = New Size(width, height), .Text = textMenu
                     }
-                    tripMenuItem(name) = itemMenustrip
+                    toolStripMenuItems(name) = menuStripItem
 
-                    menuStrips(menuStripName).Items.Add(itemMenustrip)
-                    AddHandler itemMenustrip.Click, AddressOf MENUTRIP_Click
+                    menuStrips(menuStripName).Items.Add(menuStripItem)
+                    AddHandler menuStripItem.Click, AddressOf MenuStripItem_Click
                 End If
             Next
         Next
@@ -343,7 +336,7 @@ Public Class XmlToFormGenerator
 
             End Select
         Next
-        Dim j As Integer = 0
+        Dim hiddenCount As Integer = 0
 
 
         For Each node As XmlNode In controlNodes
@@ -450,18 +443,18 @@ Public Class XmlToFormGenerator
 
 
             ' A non-blank Visible string is converted to Boolean. Controls saved as "False" or
-            ' "false" are recorded in visibleControl, so F4 restores them hidden and Ctrl+H can
+            ' "false" are recorded in hiddenControls, so F4 restores them hidden and Ctrl+H can
             ' reveal them.
             If Trim(visible) <> "" Then
                 control.Visible = visible
                 If visible = "False" Or visible = "false" Then
 
 
-                    ' ReDim Preserve grows the array by one per hidden control; j is the next free
-                    ' index.
-                    ReDim Preserve visibleControl(j)
-                    visibleControl(j) = name
-                    j += 1
+                    ' ReDim Preserve grows the array by one per hidden control; hiddenCount is the
+                    ' next free index.
+                    ReDim Preserve hiddenControls(hiddenCount)
+                    hiddenControls(hiddenCount) = name
+                    hiddenCount += 1
                 End If
             End If
 
@@ -482,24 +475,20 @@ Public Class XmlToFormGenerator
             If Trim(backColorG) <> "" Then
                 control.BackColor = Color.FromArgb(CInt(backColorR), CInt(backColorG), CInt(backColorB))
             ElseIf Trim(backColorR) <> "" Then
-                Dim namecolor As String = backColorR
-                Dim namedColor As Color = GetType(SystemColors).GetProperty(namecolor).GetValue(Nothing)
+                Dim namedColor As Color = GetType(SystemColors).GetProperty(backColorR).GetValue(Nothing)
                 control.BackColor = namedColor
             ElseIf Trim(backColorB) <> "" Then
-                Dim namecolor As String = backColorB
-                Dim namedColor As Color = GetType(Color).GetProperty(namecolor).GetValue(Nothing)
+                Dim namedColor As Color = GetType(Color).GetProperty(backColorB).GetValue(Nothing)
                 control.BackColor = namedColor
             End If
 
             If Trim(foreColorG) <> "" Then
                 control.ForeColor = Color.FromArgb(CInt(foreColorR), CInt(foreColorG), CInt(foreColorB))
             ElseIf Trim(foreColorR) <> "" Then
-                Dim namecolor As String = foreColorR
-                Dim namedColor As Color = GetType(SystemColors).GetProperty(namecolor).GetValue(Nothing)
+                Dim namedColor As Color = GetType(SystemColors).GetProperty(foreColorR).GetValue(Nothing)
                 control.ForeColor = namedColor
             ElseIf Trim(foreColorB) <> "" Then
-                Dim namecolor As String = foreColorB
-                Dim namedColor As Color = GetType(Color).GetProperty(namecolor).GetValue(Nothing)
+                Dim namedColor As Color = GetType(Color).GetProperty(foreColorB).GetValue(Nothing)
                 control.ForeColor = namedColor
             End If
 
@@ -516,7 +505,7 @@ Public Class XmlToFormGenerator
                 End If
                 control.Location = New Point(x - 5, y - 5)
                 control.BringToFront()
-                ToolStripPanel.Controls.Add(control)
+                toolbarPanel.Controls.Add(control)
 
             End If
             ' Until the control is placed on the form, Visible reads its own setting, which the
@@ -550,7 +539,7 @@ Public Class XmlToFormGenerator
 
         ' Added last, the toolbar panel sits lowest in z-order, so any control overlapping it is
         ' drawn on top.
-        generatedForm.Controls.Add(ToolStripPanel)
+        generatedForm.Controls.Add(toolbarPanel)
         ' This must run after every control is in allControls, because F4 restores to this
         ' snapshot.
         SaveInitialState()
@@ -648,7 +637,7 @@ Public Class XmlToFormGenerator
 
     End Sub
 
-    Private Sub MENUTRIP_Click(sender As Object, e As EventArgs)
+    Private Sub MenuStripItem_Click(sender As Object, e As EventArgs)
         Dim control As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         If detailsForm Is Nothing OrElse detailsForm.IsDisposed Then
             detailsForm = New details(control, generatedForm.Width, generatedForm.Height)
@@ -664,7 +653,7 @@ Public Class XmlToFormGenerator
 
     End Sub
 
-    Private Sub MENU1_Click(sender As Object, e As EventArgs)
+    Private Sub ToolbarButton_Click(sender As Object, e As EventArgs)
         Dim control As ToolStripButton = CType(sender, ToolStripButton)
         If detailsForm Is Nothing OrElse detailsForm.IsDisposed Then
             detailsForm = New details(control, generatedForm.Width, generatedForm.Height)
@@ -700,12 +689,8 @@ Public Class XmlToFormGenerator
         End If
     End Sub
     Private Sub Control_Focus(sender As Object, e As EventArgs)
-        Dim control As Control = CType(sender, Control)
-
-        Dim status As TextBox = txtStatus
     End Sub
     Private Sub Control_Leave(sender As Object, e As EventArgs)
-        Dim control As Control = CType(sender, Control)
     End Sub
 
     ''' <summary>
@@ -783,20 +768,20 @@ Public Class XmlToFormGenerator
     ''' Holds the names of controls saved as hidden. It stays Nothing until the first one is found,
     ''' which is why callers test for Nothing.
     ''' </summary>
-    Dim visibleControl As String()
+    Dim hiddenControls As String()
     ''' <summary>
     ''' Names of the controls that the build left hidden: saved hidden, in the toolbar band or lamps.
     ''' </summary>
     Private hiddenAtBuild As New List(Of String)
-    Dim isVisible As Boolean = False
+    Dim hiddenShown As Boolean = False
     Public Sub SaveInitialState()
         initialControlStates.Clear()
         For Each ctrl In allControls.Values
             Dim isVisibleControl As Boolean = True
             ' SaveInitialState runs before the form is shown, and until then Visible reads False
-            ' for every control. The saved visibility therefore comes from the visibleControl
+            ' for every control. The saved visibility therefore comes from the hiddenControls
             ' and hiddenAtBuild lists, not from ctrl.Visible.
-            If (visibleControl IsNot Nothing AndAlso visibleControl.Contains(ctrl.Name)) OrElse hiddenAtBuild.Contains(ctrl.Name) Then
+            If (hiddenControls IsNot Nothing AndAlso hiddenControls.Contains(ctrl.Name)) OrElse hiddenAtBuild.Contains(ctrl.Name) Then
                 isVisibleControl = False
             End If
             initialControlStates(ctrl.Name) = New ControlState With {
@@ -853,12 +838,12 @@ Public Class XmlToFormGenerator
         ' Ctrl+H toggles, and the first press shows the hidden controls. They are painted
         ' BlueViolet, and the colour stays when they are hidden again until F4 restores colours.
         If e.Control AndAlso e.KeyCode = Keys.H Then
-            If visibleControl IsNot Nothing Then
-                isVisible = Not isVisible
+            If hiddenControls IsNot Nothing Then
+                hiddenShown = Not hiddenShown
 
                 For Each ctrl In GetAllControlsRecursive(generatedForm)
-                    If visibleControl.Contains(ctrl.Name) Then
-                        ctrl.Visible = isVisible
+                    If hiddenControls.Contains(ctrl.Name) Then
+                        ctrl.Visible = hiddenShown
                         ctrl.BackColor = Color.BlueViolet
 
                     End If
@@ -1112,10 +1097,9 @@ Public Class XmlToFormGenerator
         Next
     End Sub
     Private Sub CheckSize()
-        Dim SizeError As New List(Of Control)()
+        Dim sizeErrors As New List(Of Control)()
 
         For Each kvp In allControls
-            Dim lowName = kvp.Key.ToLower()
             Dim ctrl = kvp.Value
             ' Widths of the form 3n+1 pass: 31, 34 and 100 are accepted, while 30 and 32 are
             ' flagged. The width includes any space offset.
@@ -1126,10 +1110,10 @@ Public Class XmlToFormGenerator
             If ctrl.GetType().Name = "MenuStrip" Or ctrl.Name = "SYSDT" Or ctrl.Name = "RMODE" Then
                 Continue For
             End If
-            SizeError.Add(ctrl)
+            sizeErrors.Add(ctrl)
         Next
 
-        ' Restore colors for previously found SizeError controls
+        ' Restore colors for previously highlighted controls
         If lastSearchControls.Count > 0 Then
             For Each ctrl In lastSearchControls
                 If lastSearchControlColors.ContainsKey(ctrl) Then
@@ -1142,15 +1126,15 @@ Public Class XmlToFormGenerator
         lastSearchControls.Clear()
         lastSearchControlColors.Clear()
 
-        If SizeError.Count > 0 Then
-            For Each ctrl In SizeError
+        If sizeErrors.Count > 0 Then
+            For Each ctrl In sizeErrors
                 ' Store the initial color and set new background color
                 lastSearchControlColors(ctrl) = ctrl.BackColor
                 ctrl.BackColor = Color.Orange
                 ctrl.Focus()
             Next
             ' Save found controls if needed for future operations
-            lastSearchControls.AddRange(SizeError)
+            lastSearchControls.AddRange(sizeErrors)
         Else
             MessageBox.Show("Control not found!", "Find control", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtStatus.Focus()
@@ -1295,7 +1279,7 @@ Public Class XmlToFormGenerator
             Dim dataForm As New FormGridView()
             dataForm.type = "slistUsing"
             dataForm.Text = "Slist Using"
-            AddHandler dataForm.RowSelected_UsingSlist, AddressOf HandleRowSelected1
+            AddHandler dataForm.RowSelected_UsingSlist, AddressOf HandleSlistUsingRowSelected
 
             dataForm.StartPosition = FormStartPosition.CenterScreen
             dataForm.Width = 500
@@ -1311,7 +1295,7 @@ Public Class XmlToFormGenerator
             MessageBox.Show("No data found!", "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
-    Private Sub HandleRowSelected1(selectedSlist As String)
+    Private Sub HandleSlistUsingRowSelected(selectedSlist As String)
         HighlightControls_UsingSlist_FromList(selectedSlist)
     End Sub
     Private Sub HighlightControls_UsingSlist_FromList(selectedSlist As String)
@@ -1319,15 +1303,15 @@ Public Class XmlToFormGenerator
         ' control turns pink if its name contains "_" plus the part before the first dot of any of
         ' them.
         Dim matchingEntries = slistList.Where(Function(x) x.Item2 = Trim(selectedSlist))
-        Dim resultTuples = matchingEntries.[Select](Function(x) x.Item1).Distinct()
+        Dim unitIds = matchingEntries.[Select](Function(x) x.Item1).Distinct()
 
         For Each ctrl In allControls.Values
             Dim found As Boolean = False
 
-            For Each tupleItem In resultTuples
-                Dim firstItem As String = tupleItem.Split("."c)(0)
+            For Each unitId In unitIds
+                Dim unitName As String = unitId.Split("."c)(0)
 
-                If Not String.IsNullOrEmpty(ctrl.Name) AndAlso ctrl.Name.Contains($"_{firstItem}") Then
+                If Not String.IsNullOrEmpty(ctrl.Name) AndAlso ctrl.Name.Contains($"_{unitName}") Then
                     ctrl.BackColor = System.Drawing.Color.Pink
                     found = True
                     Exit For
