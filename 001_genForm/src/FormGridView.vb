@@ -93,8 +93,8 @@ Public Class FormGridView
 
             ' The designer and resource files come from the folder of filePath, e.g.
             ' D:\NET\WND\ABC.DESIGNER.VB and D:\NET\WND\ABC.resX.
-            Dim resxFilePath As String = IO.Path.GetDirectoryName(filePath)
-            resxFilePath = $"{resxFilePath}\{Trim(PRGID)}.DESIGNER.VB"
+            Dim newDesignerFilePath As String = IO.Path.GetDirectoryName(filePath)
+            newDesignerFilePath = $"{newDesignerFilePath}\{Trim(PRGID)}.DESIGNER.VB"
 
             Dim newResxFilePath As String = IO.Path.GetDirectoryName(filePath)
             newResxFilePath = $"{newResxFilePath}\{Trim(PRGID)}.resX"
@@ -103,7 +103,7 @@ Public Class FormGridView
             ' screen's values. A missing .smr file throws here.
             smrItem = ReadObjFromSMR(NetPath, PRGID)
 
-            Dim processor As New DesignFileProcessor(resxFilePath, newOutputXmlPath, newResxFilePath, PRGID)
+            Dim processor As New DesignFileProcessor(newDesignerFilePath, newOutputXmlPath, newResxFilePath, PRGID)
             processor.ProcessDesignFile()
 
             Dim form = New XmlToFormGenerator(newOutputXmlPath, processor.haveToolbar, newResxFilePath,

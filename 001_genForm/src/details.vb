@@ -1,10 +1,5 @@
 Imports System.Data
-Imports System.Data.SqlClient
-Imports System.Data.OleDb
-Imports System.Runtime.InteropServices
-Imports System.Drawing.Printing
 Imports Oracle.ManagedDataAccess.Client
-Imports Oracle.ManagedDataAccess.Types
 Public Class details
     Public FWidth As Integer
     Public FHeight As Integer
@@ -179,7 +174,7 @@ Public Class details
         End If
         ' Each style word carries a trailing space, so the text ends with a space whenever a style
         ' is set.
-        HD_FONT.Text = ctrl.Font.Name.ToString & " - " & ctrl.Font.Size.ToString & "pt - " & strStyle
+        HD_FONT.Text = ctrl.Font.Name & " - " & ctrl.Font.Size.ToString & "pt - " & strStyle
         lblCOLOR.Text = ctrl.ForeColor.Name
         lblBACKCOLR.Text = ctrl.BackColor.Name
 
@@ -205,7 +200,7 @@ Public Class details
         HD_X.Text = ""
         HD_Y.Text = ""
         HD_VISIBLE.Text = ctrl.Visible.ToString
-        HD_FONT.Text = ctrl.Font.Name.ToString & " - " & ctrl.Font.Size.ToString & "pt "
+        HD_FONT.Text = ctrl.Font.Name & " - " & ctrl.Font.Size.ToString & "pt "
         lblCOLOR.Text = ctrl.ForeColor.Name
         lblBACKCOLR.Text = ctrl.BackColor.Name
 
@@ -247,7 +242,7 @@ Public Class details
         HD_X.Text = ""
         HD_Y.Text = ""
         HD_VISIBLE.Text = ctrl.Visible.ToString
-        HD_FONT.Text = ctrl.Font.Name.ToString & " - " & ctrl.Font.Size.ToString & "pt "
+        HD_FONT.Text = ctrl.Font.Name & " - " & ctrl.Font.Size.ToString & "pt "
         lblCOLOR.Text = ctrl.ForeColor.Name
         lblBACKCOLR.Text = ctrl.BackColor.Name
 
@@ -289,7 +284,7 @@ Public Class details
         HD_X.Text = ctrl.Location.X
         HD_Y.Text = ctrl.Location.Y
         HD_VISIBLE.Text = ctrl.Visible.ToString
-        HD_FONT.Text = ctrl.Font.Name.ToString & " - " & ctrl.Font.Size.ToString & "pt "
+        HD_FONT.Text = ctrl.Font.Name & " - " & ctrl.Font.Size.ToString & "pt "
         lblCOLOR.Text = ctrl.ForeColor.Name
         lblBACKCOLR.Text = ctrl.BackColor.Name
 
