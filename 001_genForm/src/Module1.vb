@@ -2,12 +2,7 @@ Imports System.IO
 Imports Oracle.ManagedDataAccess.Client
 Module Module1
 
-    Private lastSearchControls As New List(Of Control)()
-    Private lastSearchControlColors As New Dictionary(Of Control, Color)()
-    Private haveToolbar As Boolean = False
-
     Public smrItem As Dictionary(Of String, String) = New Dictionary(Of String, String)
-    Private AllSlist As Dictionary(Of String, SlistInfo) = New Dictionary(Of String, SlistInfo)
 
     Public Schema As String = "CYNOTOR_RPS"
     Public Host As String = "localhost"

@@ -471,8 +471,8 @@ Public Class details
     ''' "-2,1".
     ''' </summary>
     Public Function ScaleSizeCal(ByVal n As Integer) As String
-        Dim mnWidth As Integer = Math.Floor((n - 1) / 3)   'tab開始位置
-        Dim nTabstart As Integer = (3 * mnWidth) + 1   'tab中位置
+        Dim cellIndex As Integer = Math.Floor((n - 1) / 3)
+        Dim nTabstart As Integer = (3 * cellIndex) + 1   'tab開始位置
         Dim nTabend As Integer = nTabstart + 3 'tab終了位置
         If n = nTabstart Then
             Return nTabstart.ToString
